@@ -228,8 +228,8 @@ Public Class Form1
         Dim result = RunDiskPart(script)
         Log(result, Color.FromArgb(180, 255, 180))
 
-        ' Success is judged only by whether SUCCESSFULLY or ONLINE appears anywhere in the output.
-        If result.ToUpper().Contains("SUCCESSFULLY") OrElse result.ToUpper().Contains("ONLINE") Then
+        ' Success is judged only by whether SUCCESSFULLY appears anywhere in the output.
+        If result.ToUpper().Contains("SUCCESSFULLY") Then
             SetStatus("Drive unlocked via DiskPart.", Color.FromArgb(20, 120, 20))
             MessageBox.Show("Disk " & disk & " brought online. Read-only cleared." & Chr(13) & Chr(10) &
                         "Refresh File Explorer to verify.",
@@ -372,8 +372,9 @@ Public Class Form1
         dlg.Controls.AddRange({lbl, txt, ok, cancel})
         ' Enter confirms through the OK button, and Esc cancels through the Cancel button.
         dlg.AcceptButton = ok : dlg.CancelButton = cancel
-        If dlg.ShowDialog(Me) = DialogResult.OK Then Return txt.Text
-        Return ""
+        Dim answer = If(dlg.ShowDialog(Me) = DialogResult.OK, txt.Text, "")
+        dlg.Dispose()
+        Return answer
     End Function
 
     ' ═══════════════════════════════════════════════════════════════
@@ -398,8 +399,8 @@ Public Class Form1
         Dim lockResult = RunManageBde("-lock " & drive & " -ForceDismount")
         Log(lockResult, Color.FromArgb(200, 200, 150))
 
-        ' Success is judged only by LOCKED or SUCCESSFULLY appearing in the lock command's output.
-        If lockResult.ToUpper().Contains("LOCKED") OrElse
+        ' Success is judged only by NOW LOCKED or SUCCESSFULLY appearing in the lock command's output.
+        If lockResult.ToUpper().Contains("NOW LOCKED") OrElse
        lockResult.ToUpper().Contains("SUCCESSFULLY") Then
             Log("RESULT: Drive is RE-LOCKED. Password required to access again.",
             Color.FromArgb(100, 220, 120))

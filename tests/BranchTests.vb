@@ -52,10 +52,14 @@ Public Class BranchTests
     End Sub
 
     <Fact>
-    Public Sub ReLockOfAVolumeThatIsNotEncryptedFails()
+    Public Sub ReLockOfAVolumeThatIsNotEncryptedOrTheSystemDriveFails()
         Volume("Online", "NotEncrypted")
         Assert.Equal("Re-lock failed — close open files on drive and retry.", Click(Form.Btn_ReLock, "OK"))
         Assert.Equal(Drive & "|0|Online|NotEncrypted|letmein", Row())
+        Volume("Online", "ProtectionOn")
+        Environment.SetEnvironmentVariable("SystemDrive", Drive)
+        Assert.Equal("Re-lock failed — close open files on drive and retry.", Click(Form.Btn_ReLock, "OK"))
+        Assert.Equal(Drive & "|0|Online|ProtectionOn|letmein", Row())
     End Sub
 
     <Fact>

@@ -18,6 +18,7 @@ Public MustInherit Class FormTest
 
     Protected Sub New()
         Environment.SetEnvironmentVariable("DPM_VOLUMES", Table)
+        Environment.SetEnvironmentVariable("SystemDrive", Nothing)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Dim app = Activator.CreateInstance(GetType(Form1).Assembly.GetType("DriveProtectionManager.My.MyApplication"), True)
         app.GetType().GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)

@@ -35,6 +35,10 @@ Module ManageBde
             Case "-autounlock"
                 Console.WriteLine("Automatic unlocking is disabled for volume {0}.", drive)
             Case "-lock"
+                ' Windows can't lock the volume it runs from, the one that %SystemDrive% names.
+                If String.Equals(drive, Environment.GetEnvironmentVariable("SystemDrive"), StringComparison.OrdinalIgnoreCase) Then
+                    Return Fail("The volume " & drive & " could not be locked because it is in use by the operating system.")
+                End If
                 v.State = "Locked"
                 Console.WriteLine("The volume {0} is now locked.", drive)
             Case Else
