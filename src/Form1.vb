@@ -15,7 +15,7 @@ Public Class Form1
         For Each d In DriveInfo.GetDrives()
             ' "E:\" becomes "E:", the form that manage-bde takes and that the DiskPart row match
             ' strips down to a bare letter.
-            Cmb_Drive.Items.Add(d.Name.TrimEnd(Chr(92)))
+            Cmb_Drive.Items.Add(d.Name.TrimEnd("\"c))
         Next
         If Cmb_Drive.Items.Count > 0 Then Cmb_Drive.SelectedIndex = 0
     End Sub
@@ -50,7 +50,7 @@ Public Class Form1
                 Dim o = p.StandardOutput.ReadToEnd()
                 Dim e = p.StandardError.ReadToEnd()
                 p.WaitForExit()
-                Return If(String.IsNullOrWhiteSpace(e), o, o & Chr(13) & Chr(10) & "[stderr] " & e)
+                Return If(String.IsNullOrWhiteSpace(e), o, o & vbCrLf & "[stderr] " & e)
             End Using
         Catch ex As Exception
             Return "[Error] " & ex.Message
@@ -78,7 +78,7 @@ Public Class Form1
         Txt_Log.SelectionStart = Txt_Log.TextLength
         Txt_Log.SelectionLength = 0
         Txt_Log.SelectionColor = c
-        Txt_Log.AppendText(msg & Chr(13) & Chr(10))
+        Txt_Log.AppendText(msg & vbCrLf)
         Txt_Log.ScrollToCaret()
     End Sub
 
@@ -104,7 +104,7 @@ Public Class Form1
         Log("── Button 1: Check DiskPart Lock ──────", Color.FromArgb(120, 180, 255))
         Log("Drive: " & drive)
 
-        Dim res = RunDiskPart("list volume" & Chr(13) & Chr(10) & "exit")
+        Dim res = RunDiskPart("list volume" & vbCrLf & "exit")
         Log(res, Color.FromArgb(200, 200, 150))
 
         ' For "E:" this gives "E". The drive is matched as " E " inside a list volume row, or as a
@@ -113,19 +113,19 @@ Public Class Form1
         Dim found = False
 
         ' Splitting on both CRLF and LF handles either line ending. Empty rows are dropped.
-        For Each ln In res.Split(New String() {Chr(13) & Chr(10), Chr(10)}, StringSplitOptions.RemoveEmptyEntries)
+        For Each ln In res.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
             If ln.Contains(" " & dl & " ") OrElse ln.TrimEnd().EndsWith(" " & dl) Then
                 found = True
                 If ln.ToUpper().Contains("NO MEDIA") OrElse ln.ToUpper().Contains("OFFLINE") Then
                     Log("RESULT: Drive is OFFLINE / DiskPart-locked.", Color.FromArgb(255, 100, 100))
                     SetStatus("Drive " & drive & " is DiskPart-locked (offline).", Color.FromArgb(180, 30, 30))
-                    MessageBox.Show("Drive " & drive & " is OFFLINE or has no media." & Chr(13) & Chr(10) &
+                    MessageBox.Show("Drive " & drive & " is OFFLINE or has no media." & vbCrLf &
                                 "Use Button 3 to bring it back online.",
                                 "DiskPart Lock Detected", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Else
                     Log("RESULT: Drive is ONLINE — no DiskPart lock.", Color.FromArgb(100, 220, 120))
                     SetStatus("Drive " & drive & " is online (no DiskPart lock).", Color.FromArgb(20, 120, 20))
-                    MessageBox.Show("Drive " & drive & " is online and accessible." & Chr(13) & Chr(10) &
+                    MessageBox.Show("Drive " & drive & " is online and accessible." & vbCrLf &
                                 "DiskPart shows no lock.",
                                 "No DiskPart Lock", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
@@ -136,7 +136,7 @@ Public Class Form1
         If Not found Then
             Log("Drive not found in DiskPart list.", Color.Yellow)
             SetStatus("Drive not visible to DiskPart.", Color.DarkOrange)
-            MessageBox.Show("Drive " & drive & " was not found in DiskPart's volume list." & Chr(13) & Chr(10) &
+            MessageBox.Show("Drive " & drive & " was not found in DiskPart's volume list." & vbCrLf &
                         "It may be offline or restricted.",
                         "Drive Not Visible", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If
@@ -162,14 +162,14 @@ Public Class Form1
         If u.Contains("PROTECTION ON") Then
             Log("RESULT: BitLocker ACTIVE — Protection ON.", Color.FromArgb(255, 140, 50))
             SetStatus("Drive " & drive & " is BitLocker protected (ON).", Color.FromArgb(180, 80, 10))
-            MessageBox.Show("BitLocker is ACTIVE on drive " & drive & "." & Chr(13) & Chr(10) &
+            MessageBox.Show("BitLocker is ACTIVE on drive " & drive & "." & vbCrLf &
                         "Use Button 4 to unlock, or Button 5 to remove.",
                         "BitLocker: ON", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
         ElseIf u.Contains("PROTECTION OFF") AndAlso Not u.Contains("FULLY DECRYPTED") Then
             Log("RESULT: BitLocker present but suspended.", Color.Yellow)
             SetStatus("Drive " & drive & " — BitLocker suspended.", Color.FromArgb(150, 110, 0))
-            MessageBox.Show("BitLocker exists on " & drive & " but is suspended." & Chr(13) & Chr(10) &
+            MessageBox.Show("BitLocker exists on " & drive & " but is suspended." & vbCrLf &
                         "Drive should be accessible without a password.",
                         "BitLocker: OFF (Suspended)", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -182,13 +182,13 @@ Public Class Form1
         ElseIf u.Contains("LOCKED") Then
             Log("RESULT: Drive is LOCKED by BitLocker.", Color.FromArgb(255, 80, 80))
             SetStatus("Drive " & drive & " is BitLocker LOCKED.", Color.FromArgb(180, 30, 30))
-            MessageBox.Show("Drive " & drive & " is locked by BitLocker." & Chr(13) & Chr(10) &
+            MessageBox.Show("Drive " & drive & " is locked by BitLocker." & vbCrLf &
                         "Use Button 4 to unlock with a password.",
                         "BitLocker Locked", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
             Log("RESULT: Could not determine status.", Color.Yellow)
             SetStatus("Status unclear — run as Administrator.", Color.DarkOrange)
-            MessageBox.Show("Could not determine BitLocker status." & Chr(13) & Chr(10) &
+            MessageBox.Show("Could not determine BitLocker status." & vbCrLf &
                         "Ensure you are running as Administrator.",
                         "Unknown", MessageBoxButtons.OK, MessageBoxIcon.Question)
         End If
@@ -203,16 +203,16 @@ Public Class Form1
 
         Dim drive = GetDrive() : If drive = "" Then Exit Sub
         Dim r = MessageBox.Show("Bring drive " & drive & " ONLINE and clear read-only?" &
-                            Chr(13) & Chr(10) & "Proceed?",
+                            vbCrLf & "Proceed?",
                             "Confirm", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If r <> DialogResult.Yes Then Exit Sub
 
         Log("── Button 3: Unlock DiskPart ───────────", Color.FromArgb(120, 255, 160))
 
-        Dim devRes = RunDiskPart("list disk" & Chr(13) & Chr(10) & "exit")
+        Dim devRes = RunDiskPart("list disk" & vbCrLf & "exit")
         Log(devRes, Color.FromArgb(200, 200, 150))
 
-        Dim disk = InputBox("See log for disk list." & Chr(13) & Chr(10) &
+        Dim disk = InputBox("See log for disk list." & vbCrLf &
                             "Enter the DISK NUMBER to bring online:", "Disk Number", "1")
         ' Only a whole number reaches the DiskPart script. Anything else, including a cancelled
         ' InputBox, ends the action.
@@ -222,16 +222,16 @@ Public Class Form1
 
         ' Each command sits on its own CRLF line, and the final exit makes DiskPart quit so that
         ' RunProcess can return.
-        Dim script = "select disk " & disk.Trim() & Chr(13) & Chr(10) &
-                     "online disk" & Chr(13) & Chr(10) &
-                     "attributes disk clear readonly" & Chr(13) & Chr(10) & "exit"
+        Dim script = "select disk " & disk.Trim() & vbCrLf &
+                     "online disk" & vbCrLf &
+                     "attributes disk clear readonly" & vbCrLf & "exit"
         Dim result = RunDiskPart(script)
         Log(result, Color.FromArgb(180, 255, 180))
 
         ' Success is judged only by whether SUCCESSFULLY appears anywhere in the output.
         If result.ToUpper().Contains("SUCCESSFULLY") Then
             SetStatus("Drive unlocked via DiskPart.", Color.FromArgb(20, 120, 20))
-            MessageBox.Show("Disk " & disk & " brought online. Read-only cleared." & Chr(13) & Chr(10) &
+            MessageBox.Show("Disk " & disk & " brought online. Read-only cleared." & vbCrLf &
                         "Refresh File Explorer to verify.",
                         "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
@@ -274,7 +274,7 @@ Public Class Form1
         Else
             SetStatus("Unlock failed — check password.", Color.FromArgb(180, 30, 30))
             Log("RESULT: Unlock failed.", Color.FromArgb(255, 100, 100))
-            MessageBox.Show("Could not unlock drive " & drive & "." & Chr(13) & Chr(10) &
+            MessageBox.Show("Could not unlock drive " & drive & "." & vbCrLf &
                         "Check the password and try again.",
                         "Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
@@ -302,7 +302,7 @@ Public Class Form1
                 Dim o = p.StandardOutput.ReadToEnd()
                 Dim e = p.StandardError.ReadToEnd()
                 p.WaitForExit()
-                Return If(String.IsNullOrWhiteSpace(e), o, o & Chr(13) & Chr(10) & "[stderr] " & e)
+                Return If(String.IsNullOrWhiteSpace(e), o, o & vbCrLf & "[stderr] " & e)
             End Using
         Catch ex As Exception
             Return "[Error] " & ex.Message
@@ -318,7 +318,7 @@ Public Class Form1
 
         Dim drive = GetDrive() : If drive = "" Then Exit Sub
         Dim r = MessageBox.Show("WARNING: Fully DECRYPT and remove BitLocker from drive " & drive & "?" &
-                            Chr(13) & Chr(10) & "Drive must be unlocked first. This may take several minutes.",
+                            vbCrLf & "Drive must be unlocked first. This may take several minutes.",
                             "Are You Sure?", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
         If r <> DialogResult.Yes Then Exit Sub
 
@@ -334,7 +334,7 @@ Public Class Form1
         If result.ToUpper().Contains("DECRYPTION") OrElse result.ToUpper().Contains("SUCCESSFULLY") Then
             SetStatus("Decryption started on " & drive & ". Use Button 2 to monitor.",
                   Color.FromArgb(20, 120, 20))
-            MessageBox.Show("BitLocker removal started for " & drive & "." & Chr(13) & Chr(10) &
+            MessageBox.Show("BitLocker removal started for " & drive & "." & vbCrLf &
                         "Use Button 2 to monitor decryption progress.",
                         "Started", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
@@ -406,17 +406,17 @@ Public Class Form1
             Color.FromArgb(100, 220, 120))
             SetStatus("Drive " & drive & " is re-locked. Password needed to access.",
                   Color.FromArgb(80, 30, 150))
-            MessageBox.Show("Drive " & drive & " has been re-locked." & Chr(13) & Chr(10) &
+            MessageBox.Show("Drive " & drive & " has been re-locked." & vbCrLf &
                         "A password will be required next time it is accessed.",
                         "Drive Re-Locked", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             Log("RESULT: Lock may have failed — check log.", Color.Yellow)
             SetStatus("Re-lock failed — close open files on drive and retry.", Color.DarkOrange)
-            MessageBox.Show("Could not re-lock drive " & drive & "." & Chr(13) & Chr(10) & Chr(13) & Chr(10) &
-                        "Common reasons:" & Chr(13) & Chr(10) &
-                        "  • Files on the drive are still open" & Chr(13) & Chr(10) &
-                        "  • Auto-unlock is enabled" & Chr(13) & Chr(10) &
-                        "  • Drive is the Windows OS drive (C:)" & Chr(13) & Chr(10) & Chr(13) & Chr(10) &
+            MessageBox.Show("Could not re-lock drive " & drive & "." & vbCrLf & vbCrLf &
+                        "Common reasons:" & vbCrLf &
+                        "  • Files on the drive are still open" & vbCrLf &
+                        "  • Auto-unlock is enabled" & vbCrLf &
+                        "  • Drive is the Windows OS drive (C:)" & vbCrLf & vbCrLf &
                         "Close all open files on the drive and try again.",
                         "Re-Lock Failed", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If

@@ -9,7 +9,7 @@ Module DiskPart
         Dim vols = Volumes.Load()
         Dim selected = -1
         For Each line In File.ReadAllLines(args(1))
-            Dim cmd = String.Join(" ", line.Split({" "c, Chr(9)}, StringSplitOptions.RemoveEmptyEntries)).ToLowerInvariant()
+            Dim cmd = String.Join(" ", line.Split({" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)).ToLowerInvariant()
             Console.WriteLine()
             If cmd = "list volume" Then
                 Console.WriteLine("  Volume ###  Ltr  Status")
