@@ -391,9 +391,9 @@ Public Class Form1
         Log("Drive: " & drive)
 
         ' Disable auto-unlock so the drive stays locked
-        Dim enableAutoUnlock = RunManageBde("-autounlock -disable " & drive)
+        Dim autoUnlockResult = RunManageBde("-autounlock -disable " & drive)
         ' This result is only logged. The lock below runs whatever it says.
-        Log("Auto-unlock disable: " & enableAutoUnlock, Color.FromArgb(180, 180, 180))
+        Log("Auto-unlock disable: " & autoUnlockResult, Color.FromArgb(180, 180, 180))
 
         ' Lock the drive — requires re-entering password to access
         Dim lockResult = RunManageBde("-lock " & drive & " -ForceDismount")
